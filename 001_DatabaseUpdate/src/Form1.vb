@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.Data.SqlClient
-Imports FirebirdSql.Data.Firebird
+Imports FirebirdSql.Data.FirebirdClient
 
 Public Class Form1
     Public L_PassCode As String
@@ -216,8 +216,8 @@ Public Class Form1
     End Sub
 
     Private Sub UpdateDataFB(ByVal vText As String, ByVal vSP_File As String, ByVal vRecNo As Integer)
-        Dim myCmd As New FirebirdSql.Data.Firebird.FbCommand
-        Dim myCon As FirebirdSql.Data.Firebird.FbConnection
+        Dim myCmd As New FirebirdSql.Data.FirebirdClient.FbCommand
+        Dim myCon As FirebirdSql.Data.FirebirdClient.FbConnection
         Dim strConnect As String
 
         strConnect = "User=" & Trim(txtUserName.Text) & _
@@ -226,7 +226,7 @@ Public Class Form1
                   ";DataSource=" & Trim(txtServerName.Text) & _
                   ";Port=3050;Dialect=3;Charset=NONE;Role=;Connection lifetime=0;Connection timeout=15;Pooling=True;Packet Size=8192;Server Type=0"
 
-        myCon = New FirebirdSql.Data.Firebird.FbConnection(strConnect)
+        myCon = New FirebirdSql.Data.FirebirdClient.FbConnection(strConnect)
 
         Dim ds As New DataSet
         Dim lv1 As ListViewItem
