@@ -16,6 +16,7 @@ Public Class Form1
 
         Dim di As New IO.DirectoryInfo(Application.StartupPath & "\StoredProcedure")
         Dim aryFi As IO.FileInfo() = di.GetFiles("*.sql")
+        Array.Sort(aryFi, Function(a, b) String.Compare(a.Name, b.Name, StringComparison.OrdinalIgnoreCase))
         Dim fi As IO.FileInfo
         Dim vUserAccess As String = ""
 
@@ -45,7 +46,7 @@ Public Class Form1
             For Each fi In aryFi
                 lngCount += 1
                 strItems(0) = lngCount
-                strItems(1) = fi.ToString()
+                strItems(1) = fi.Name
                 lv1 = New ListViewItem(strItems)
                 ListView1.Items.Add(lv1)
             Next
