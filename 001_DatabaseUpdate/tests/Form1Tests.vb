@@ -165,6 +165,55 @@ Public Class Form1Tests
         FbConnection.DropDatabase(connect)
     End Sub
 
+    ' Starts a program on the given X display.
+    Private Shared Function Run(ByVal program As String, ByVal arguments As String, ByVal display As String, Optional ByVal folder As String = "") As Process
+        Dim start As New ProcessStartInfo(program, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = folder}
+        start.EnvironmentVariables("DISPLAY") = display
+        Return Process.Start(start)
+    End Function
+
+    Private Shared Sub Xdotool(ByVal display As String, ByVal arguments As String)
+        Using tool As Process = Run("xdotool", arguments, display)
+            tool.WaitForExit()
+        End Using
+    End Sub
+
+    ' Dialect 3 ends the program, so the program runs as the user starts it, on a display of its own,
+    ' where xdotool enters the database, clicks Dialect 3 and answers the message.
+    <Fact>
+    Public Sub Dialect3RunsGfixOnTheEnteredDatabaseAndExits()
+        Dim database As String = Path.Combine(Path.GetTempPath(), "dialect" & Guid.NewGuid().ToString("N") & ".fdb")
+        Dim connect As String = "User=SYSDBA;Password=masterkey;DataSource=localhost;Database=" & database
+        FbConnection.CreateDatabase(connect & ";Dialect=1")
+        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DatabaseUpdate.exe")
+        Dim programFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StoredProcedure")
+        File.WriteAllText(Path.Combine(programFolder, "conf.ini"), "type=FB")
+        Dim work As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        Dim screen As Process = Run("Xvfb", "-displayfd 1 -screen 0 1280x1024x24", "")
+        Try
+            Dim display As String = ":" & screen.StandardOutput.ReadLine
+            Using program As Process = Run("mono", """" & exe & """", display, work)
+                Xdotool(display, "search --sync --onlyvisible --name ""^Database Update - """)
+                Xdotool(display, "search --onlyvisible --name ""^localhost$"" mousemove --window %1 5 5 click 1 key Tab type " & database)
+                Xdotool(display, "search --onlyvisible --name ""^Dialect 3$"" mousemove --window %1 5 5 click 1")
+                Xdotool(display, "search --sync --onlyvisible --name ""^OK$"" mousemove --window %1 5 5 click 1")
+                Assert.True(program.WaitForExit(30000))
+            End Using
+            Assert.Contains("gfix -user ""SYSDBA"" -password ""masterkey"" ""localhost:" & database & """ -sql_dialect 3", File.ReadAllText(Path.Combine(work, "cmd.bat")))
+            Threading.Thread.Sleep(3000)
+            Using check As New FbConnection(connect)
+                check.Open()
+                Assert.Equal(3, New FbCommand("SELECT MON$SQL_DIALECT FROM MON$DATABASE", check).ExecuteScalar())
+            End Using
+        Finally
+            screen.Kill()
+            File.Delete(Path.Combine(programFolder, "conf.ini"))
+            Directory.Delete(work, True)
+        End Try
+        FbConnection.ClearAllPools()
+        FbConnection.DropDatabase(connect)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         boxes.Dispose()
         For Each open As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
