@@ -27,7 +27,7 @@ Public Class Form1Tests
         Return form
     End Function
 
-    ' Answers each message box that the form shows, and keeps its text.
+    ' Answers each message box that the form shows, and keeps its text (Mono's message box form holds it in msgbox_text).
     Private Sub boxes_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles boxes.Tick
         For Each open As Form In Application.OpenForms
             If Not TypeOf open Is Form1 AndAlso open.DialogResult = DialogResult.None Then
