@@ -7,7 +7,7 @@ Public Class Form1
     Public count As Integer
     Public ex_SP As String
     Public dRow As DataRow
-    Public SQLTyp As String
+    Public SQLTyp As String = ""
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         grpTxt.Enabled = False

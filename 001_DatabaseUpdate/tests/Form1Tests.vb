@@ -69,6 +69,7 @@ Public Class Form1Tests
         Assert.Equal({"ADMIN", "CLERK"}, Cells(Find(form, "DGV_useraccess"), 0))
         Assert.Equal({RandomPassword.Generate.GeneratePassword(today & "ADMIN"), RandomPassword.Generate.GeneratePassword(today & "CLERK")},
                      Cells(Find(form, "DGV_useraccess"), 2))
+        Assert.Equal("Database Update -  v2.5.1", Start("version=2.5.1", "").Text)
     End Sub
 
     Private Shared Sub Click(ByVal form As Form1, ByVal name As String)
