@@ -330,7 +330,7 @@ Public Class Form1
     End Function
 
     Private Function GetVersion()
-        Dim strFileSize As String = ""
+        Dim strVersion As String = ""
         Dim getConf As String
         Dim tmp_sql As String = ""
 
@@ -343,19 +343,19 @@ Public Class Form1
                 While sr.Peek <> -1
                     tmp_sql = sr.ReadLine
                     If tmp_sql.IndexOf("version=") <> -1 Then
-                        strFileSize &= tmp_sql
+                        strVersion &= tmp_sql
                     End If
                 End While
-                strFileSize = Trim(strFileSize.Replace("version=", ""))
+                strVersion = Trim(strVersion.Replace("version=", ""))
             End Using
         Else
-            strFileSize = "1.0.0"
+            strVersion = "1.0.0"
         End If
-        Return strFileSize
+        Return strVersion
     End Function
 
     Private Function GetProduct()
-        Dim strFileSize As String = ""
+        Dim strProduct As String = ""
         Dim getConf As String
         Dim tmp_sql As String = ""
 
@@ -368,17 +368,17 @@ Public Class Form1
                 While sr.Peek <> -1
                     tmp_sql = sr.ReadLine
                     If tmp_sql.IndexOf("product=") <> -1 Then
-                        strFileSize &= tmp_sql
+                        strProduct &= tmp_sql
                     End If
                 End While
-                strFileSize = Trim(strFileSize.Replace("product=", ""))
+                strProduct = Trim(strProduct.Replace("product=", ""))
             End Using
         End If
-        Return strFileSize
+        Return strProduct
     End Function
 
     Private Function GetPAPServer()
-        Dim strFileSize As String = ""
+        Dim strServer As String = ""
         Dim getConf As String
         Dim tmp_sql As String = ""
 
@@ -391,13 +391,13 @@ Public Class Form1
                 While sr.Peek <> -1
                     tmp_sql = sr.ReadLine
                     If tmp_sql.IndexOf("IPAddress=") <> -1 Then
-                        strFileSize &= tmp_sql
+                        strServer &= tmp_sql
                     End If
                 End While
-                strFileSize = Trim(strFileSize.Replace("IPAddress=", ""))
+                strServer = Trim(strServer.Replace("IPAddress=", ""))
             End Using
         End If
-        Return strFileSize
+        Return strServer
     End Function
 
     Sub read_txt()
