@@ -307,7 +307,7 @@ Public Class Form1
         Dim ini_path As String
 
         Dim getConf As String
-        Dim tmp_sql As String = ""
+        Dim sLine As String = ""
 
         getConf = Application.StartupPath
         ini_path = getConf & "\StoredProcedure\conf.ini"
@@ -316,9 +316,9 @@ Public Class Form1
         If File.Exists(ini_path) Then
             Using sr As New StreamReader(ini_path)
                 While sr.Peek <> -1
-                    tmp_sql = sr.ReadLine
-                    If tmp_sql.IndexOf("type=") <> -1 Then
-                        SQLTyp &= tmp_sql
+                    sLine = sr.ReadLine
+                    If sLine.IndexOf("type=") <> -1 Then
+                        SQLTyp &= sLine
                     End If
                 End While
                 SQLTyp = Trim(SQLTyp.Replace("type=", ""))
@@ -332,7 +332,7 @@ Public Class Form1
     Private Function GetVersion()
         Dim strVersion As String = ""
         Dim getConf As String
-        Dim tmp_sql As String = ""
+        Dim sLine As String = ""
 
         getConf = Application.StartupPath
         Dim ini_path As String = getConf & "\StoredProcedure\conf.ini"
@@ -341,9 +341,9 @@ Public Class Form1
         If File.Exists(ini_path) Then
             Using sr As New StreamReader(ini_path)
                 While sr.Peek <> -1
-                    tmp_sql = sr.ReadLine
-                    If tmp_sql.IndexOf("version=") <> -1 Then
-                        strVersion &= tmp_sql
+                    sLine = sr.ReadLine
+                    If sLine.IndexOf("version=") <> -1 Then
+                        strVersion &= sLine
                     End If
                 End While
                 strVersion = Trim(strVersion.Replace("version=", ""))
@@ -357,7 +357,7 @@ Public Class Form1
     Private Function GetProduct()
         Dim strProduct As String = ""
         Dim getConf As String
-        Dim tmp_sql As String = ""
+        Dim sLine As String = ""
 
         getConf = Application.StartupPath
         Dim ini_path As String = getConf & "\StoredProcedure\conf.ini"
@@ -366,9 +366,9 @@ Public Class Form1
         If File.Exists(ini_path) Then
             Using sr As New StreamReader(ini_path)
                 While sr.Peek <> -1
-                    tmp_sql = sr.ReadLine
-                    If tmp_sql.IndexOf("product=") <> -1 Then
-                        strProduct &= tmp_sql
+                    sLine = sr.ReadLine
+                    If sLine.IndexOf("product=") <> -1 Then
+                        strProduct &= sLine
                     End If
                 End While
                 strProduct = Trim(strProduct.Replace("product=", ""))
@@ -380,7 +380,7 @@ Public Class Form1
     Private Function GetPAPServer()
         Dim strServer As String = ""
         Dim getConf As String
-        Dim tmp_sql As String = ""
+        Dim sLine As String = ""
 
         getConf = Application.StartupPath
         Dim ini_path As String = getConf & "\StoredProcedure\conf.ini"
@@ -389,9 +389,9 @@ Public Class Form1
         If File.Exists(ini_path) Then
             Using sr As New StreamReader(ini_path)
                 While sr.Peek <> -1
-                    tmp_sql = sr.ReadLine
-                    If tmp_sql.IndexOf("IPAddress=") <> -1 Then
-                        strServer &= tmp_sql
+                    sLine = sr.ReadLine
+                    If sLine.IndexOf("IPAddress=") <> -1 Then
+                        strServer &= sLine
                     End If
                 End While
                 strServer = Trim(strServer.Replace("IPAddress=", ""))
