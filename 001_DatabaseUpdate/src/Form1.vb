@@ -306,11 +306,9 @@ Public Class Form1
     Private Function SQLType()
         Dim ini_path As String
 
-        Dim getConf As String
         Dim sLine As String = ""
 
-        getConf = Application.StartupPath
-        ini_path = getConf & "\StoredProcedure\conf.ini"
+        ini_path = Application.StartupPath & "\StoredProcedure\conf.ini"
 
         'Check CONFIG. file
         If File.Exists(ini_path) Then
@@ -331,11 +329,9 @@ Public Class Form1
 
     Private Function GetVersion()
         Dim strVersion As String = ""
-        Dim getConf As String
         Dim sLine As String = ""
 
-        getConf = Application.StartupPath
-        Dim ini_path As String = getConf & "\StoredProcedure\conf.ini"
+        Dim ini_path As String = Application.StartupPath & "\StoredProcedure\conf.ini"
 
         'Check CONFIG. file
         If File.Exists(ini_path) Then
@@ -356,11 +352,9 @@ Public Class Form1
 
     Private Function GetProduct()
         Dim strProduct As String = ""
-        Dim getConf As String
         Dim sLine As String = ""
 
-        getConf = Application.StartupPath
-        Dim ini_path As String = getConf & "\StoredProcedure\conf.ini"
+        Dim ini_path As String = Application.StartupPath & "\StoredProcedure\conf.ini"
 
         'Check CONFIG. file
         If File.Exists(ini_path) Then
@@ -379,11 +373,9 @@ Public Class Form1
 
     Private Function GetPAPServer()
         Dim strServer As String = ""
-        Dim getConf As String
         Dim sLine As String = ""
 
-        getConf = Application.StartupPath
-        Dim ini_path As String = getConf & "\StoredProcedure\conf.ini"
+        Dim ini_path As String = Application.StartupPath & "\StoredProcedure\conf.ini"
 
         'Check CONFIG. file
         If File.Exists(ini_path) Then
