@@ -217,8 +217,8 @@ Public Class Form1
     End Sub
 
     Private Sub UpdateDataFB(ByVal vText As String, ByVal vSP_File As String, ByVal vRecNo As Integer)
-        Dim myCmd As New FirebirdSql.Data.FirebirdClient.FbCommand
-        Dim myCon As FirebirdSql.Data.FirebirdClient.FbConnection
+        Dim myCmd As New FbCommand
+        Dim myCon As FbConnection
         Dim strConnect As String
 
         strConnect = "User=" & Trim(txtUserName.Text) & _
@@ -227,7 +227,7 @@ Public Class Form1
                   ";DataSource=" & Trim(txtServerName.Text) & _
                   ";Port=3050;Dialect=3;Charset=NONE;Role=;Connection lifetime=0;Connection timeout=15;Pooling=True;Packet Size=8192;Server Type=0"
 
-        myCon = New FirebirdSql.Data.FirebirdClient.FbConnection(strConnect)
+        myCon = New FbConnection(strConnect)
 
         Dim ds As New DataSet
         Dim lv1 As ListViewItem
